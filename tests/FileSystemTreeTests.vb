@@ -22,7 +22,7 @@ Public Class FileSystemTreeTests
         Directory.Delete(folder, True)
     End Sub
 
-    ' Expands from the root down to the node of path, as a user would.
+    ' Expands from the root down to the node of target, as a user would.
     Private Function Reach(ByVal target As String) As TreeNode
         Dim node As TreeNode = tree.Nodes(0)
         node.Expand()
