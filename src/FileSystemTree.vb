@@ -23,6 +23,7 @@ Partial Public Class FileSystemTree
     Protected Function getDrives() As Object
         Dim searcher As New ManagementObjectSearcher("SELECT * From Win32_LogicalDisk ")
         Dim drives As ManagementObjectCollection = searcher.Get
+        searcher.Dispose()
         getDrives = drives
     End Function
 
@@ -132,7 +133,9 @@ Partial Public Class FileSystemTree
                 ' Directory.Exists accepts.
                 oNode.Text = oItem("Name").ToString & "\"
                 .Add(oNode)
+                oItem.Dispose()
             Next
+            oCol.Dispose()
             oNode = Nothing
         End With
         System.Windows.Forms.Cursor.Current = Cursors.Default

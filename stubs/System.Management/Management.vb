@@ -1,8 +1,10 @@
 ' A stand-in for WMI, which Mono's System.Management does not implement. It holds only what the
 ' FileSystemTree control calls, and answers its Win32_LogicalDisk query from this machine's drives.
+' It holds no handles, so Dispose has nothing to release.
 Namespace System.Management
 
     Public Class ManagementObjectSearcher
+        Inherits ComponentModel.Component
 
         ' Win32_LogicalDisk is the only class answered, so the query is not read.
         Public Sub New(ByVal queryString As String)
@@ -14,7 +16,7 @@ Namespace System.Management
     End Class
 
     Public Class ManagementObjectCollection
-        Implements IEnumerable
+        Implements IEnumerable, IDisposable
 
         Private ReadOnly disks() As ManagementObject
 
@@ -25,9 +27,13 @@ Namespace System.Management
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return disks.GetEnumerator()
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class ManagementObject
+        Inherits ComponentModel.Component
 
         Private ReadOnly drive As IO.DriveInfo
 
