@@ -15,8 +15,7 @@ Partial Public Class FileSystemTree
 
     Public ReadOnly Property pathSelected() As String
         Get
-            Dim tmpResult As String = Me.TextBox1.Text
-            pathSelected = tmpResult
+            pathSelected = Me.TextBox1.Text
         End Get
     End Property
 
