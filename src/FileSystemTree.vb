@@ -92,7 +92,7 @@ Partial Public Class FileSystemTree
         TextBox1.Text = TBstring
     End Sub
 
-    Private Sub UserControl1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FileSystemTree_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         System.Windows.Forms.Application.DoEvents()
 
