@@ -50,17 +50,17 @@ Partial Public Class FileSystemTree
                 Dim sdir() As String = IO.Directory.GetDirectories(mypath)
                 Dim flist() As String = IO.Directory.GetFiles(mypath)
 
-                Dim sFolders As String
+                Dim sPath As String
 
-                For Each sFolders In sdir
+                For Each sPath In sdir
                     nd = New TreeNode
-                    nd.Text = sFolders
+                    nd.Text = sPath
                     nd.ImageIndex = 1
                     oNode.Nodes.Add(nd)
                 Next
-                For Each sFolders In flist
+                For Each sPath In flist
                     nd = New TreeNode
-                    nd.Text = sFolders
+                    nd.Text = sPath
                     nd.ImageIndex = 2
                     nd.SelectedImageIndex = 2
                     oNode.Nodes.Add(nd)
