@@ -27,9 +27,9 @@ Partial Public Class FileSystemTree
     End Function
 
     Private Sub populateChildren(ByVal oNode As TreeNode)
-        Dim ooNode As TreeNode
-        For Each ooNode In oNode.Nodes
-            getChildren(ooNode)
+        Dim oChild As TreeNode
+        For Each oChild In oNode.Nodes
+            getChildren(oChild)
         Next
     End Sub
 
